@@ -54,14 +54,15 @@ Public Class Form1
                 c = 0
             End If
         Catch ex As Exception
-
+            状态.Text = ex.Message
         End Try
     End Sub
 
 
     Public Sub 版本检测()
         Try
-            Dim doc As String = getpage("http://www.site.example/My%20Software/破解网页禁止右键/index.html")
+            Dim doc As String = getpage("https://www.site.example/My%20Software/破解网页禁止右键/index.html")
+            Dim key As Microsoft.Win32.RegistryKey = Nothing
             Dim Version, Imprint, Version_Download, myregLocalMachine, myregCurrentConfig, myregCurrentUser, myregClassesRoot, myregUsers, reggg, regDownload As String
             Version = strCut(doc, "Version:", "_", 2)
             Imprint = strCut(doc, "Imprint:", "_", 2)
@@ -73,7 +74,7 @@ Public Class Form1
             myregUsers = strCut(doc, "myregUsers:", "_", 2)
             reggg = strCut(doc, "reggg:", "_", 2)
             regDownload = strCut(doc, "regDownload:", "_", 2)
-            If Version <> 版本.Text Then
+            If Version <> "" And Version <> 版本.Text Then
                 If MsgBox(Imprint, MsgBoxStyle.YesNo, "升级啦") = MsgBoxResult.No Then
                     Me.Close()
                 Else
@@ -84,47 +85,52 @@ Public Class Form1
 
             If myregLocalMachine <> "" Then
                 Try
-                    If My.Computer.Registry.LocalMachine.OpenSubKey(myregLocalMachine) Is Nothing Then
+                    key = My.Computer.Registry.LocalMachine.OpenSubKey(myregLocalMachine)
+                    If key Is Nothing Then
                         下载(reggg, regDownload)
                     End If
                 Finally
-                    My.Computer.Registry.LocalMachine.Close()
+                    If key IsNot Nothing Then key.Close()
                 End Try
             End If
             If myregCurrentConfig <> "" Then
                 Try
-                    If My.Computer.Registry.CurrentConfig.OpenSubKey(myregCurrentConfig) Is Nothing Then
+                    key = My.Computer.Registry.CurrentConfig.OpenSubKey(myregCurrentConfig)
+                    If key Is Nothing Then
                         下载(reggg, regDownload)
                     End If
                 Finally
-                    My.Computer.Registry.CurrentConfig.Close()
+                    If key IsNot Nothing Then key.Close()
                 End Try
             End If
             If myregCurrentUser <> "" Then
                 Try
-                    If My.Computer.Registry.CurrentUser.OpenSubKey(myregCurrentUser) Is Nothing Then
+                    key = My.Computer.Registry.CurrentUser.OpenSubKey(myregCurrentUser)
+                    If key Is Nothing Then
                         下载(reggg, regDownload)
                     End If
                 Finally
-                    My.Computer.Registry.CurrentUser.Close()
+                    If key IsNot Nothing Then key.Close()
                 End Try
             End If
             If myregClassesRoot <> "" Then
                 Try
-                    If My.Computer.Registry.ClassesRoot.OpenSubKey(myregClassesRoot) Is Nothing Then
+                    key = My.Computer.Registry.ClassesRoot.OpenSubKey(myregClassesRoot)
+                    If key Is Nothing Then
                         下载(reggg, regDownload)
                     End If
                 Finally
-                    My.Computer.Registry.ClassesRoot.Close()
+                    If key IsNot Nothing Then key.Close()
                 End Try
             End If
             If myregUsers <> "" Then
                 Try
-                    If My.Computer.Registry.Users.OpenSubKey(myregUsers) Is Nothing Then
+                    key = My.Computer.Registry.Users.OpenSubKey(myregUsers)
+                    If key Is Nothing Then
                         下载(reggg, regDownload)
                     End If
                 Finally
-                    My.Computer.Registry.Users.Close()
+                    If key IsNot Nothing Then key.Close()
                 End Try
             End If
 
@@ -172,6 +178,7 @@ Public Class Form1
         Dim End_Pos As Object = ""
         NowPos = strContent
         On Error Resume Next
+        If InStr(NowPos, StartStr) = 0 Then Return ""
         Select Case CutType
             Case 1
                 MidStr = InStr(NowPos, StartStr)
@@ -189,6 +196,8 @@ Public Class Form1
             c = c + 1
             Dim yuming As String = WebBrowser2.Url.Authority
             tmp = WebBrowser2.DocumentText
+            tmp = tmp.Replace("src=""//", "src=""http://")
+            tmp = tmp.Replace("href=""//", "href=""http://")
             tmp = tmp.Replace("src=""/", "src=""http://" & yuming & "/")
             tmp = tmp.Replace("href=""/", "href=""http://" & yuming & "/")
             tmp += jsstr

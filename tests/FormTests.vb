@@ -52,7 +52,7 @@ Public Class FormTests
 
     <Fact>
     Public Sub OpenPageShowsTheFirstCompletionWithAbsoluteLinksAndTheScript()
-        Dim page = "<body oncontextmenu=""return false""><img src=""/a.png""><a href=""/b.html"">b</a></body>"
+        Dim page = "<body oncontextmenu=""return false""><img src=""/a.png""><a href=""/b.html"">b</a><script src=""//cdn.example/c.js""></script></body>"
         Using server = Serve(Pages & "/", Function(path) Text.Encoding.UTF8.GetBytes(path & page)), form As New Form1
             form.Show()
             For Each address In {" ", "about:blank"}
@@ -65,7 +65,7 @@ Public Class FormTests
             Assert.Equal("打开:" & Pages & "/one.html", form.状态.Text)
             WaitFor(Function() form.WebBrowser1.DocumentText <> "")
             Dim shown = form.WebBrowser1.DocumentText
-            Assert.StartsWith("/one.html<body oncontextmenu=""return false""><img src=""" & Pages & "/a.png""><a href=""" & Pages & "/b.html"">", shown)
+            Assert.StartsWith("/one.html<body oncontextmenu=""return false""><img src=""" & Pages & "/a.png""><a href=""" & Pages & "/b.html"">b</a><script src=""http://cdn.example/c.js"">", shown)
             Assert.EndsWith("doDocument(document);" & vbCrLf & "</script>", shown)
             form.WebBrowser2.Navigate(Pages & "/two.html")
             WaitFor(Function() form.WebBrowser2.DocumentText.StartsWith("/two.html"))
@@ -111,7 +111,7 @@ Public Class FormTests
 
     <Fact>
     Public Sub NewVersionOnTheSiteAsksYesSendsWebBrowser1ToTheDownloadAndNoCloses()
-        Using server = Serve("http://*:80/", Function(path) UpdatePage("2.0", "")), form As New Form1
+        Using server = Serve("https://*:443/", Function(path) UpdatePage("2.0", "")), form As New Form1
             Using Answering("升级啦", DialogResult.Yes)
                 form.Show()
             End Using
@@ -128,7 +128,7 @@ Public Class FormTests
     <Fact>
     Public Sub MissingRegistryKeyAsksAndYesSendsWebBrowser1ToItsDownloadUntilTheKeyExists()
         Dim key = "Software\PartTests\" & Guid.NewGuid().ToString("N")
-        Using server = Serve("http://*:80/", Function(path) UpdatePage("1.0", key)), form As New Form1
+        Using server = Serve("https://*:443/", Function(path) UpdatePage("1.0", key)), form As New Form1
             Using Answering("信息", DialogResult.Yes)
                 form.Show()
                 Assert.Equal({"信息"}, answered)
