@@ -205,21 +205,21 @@ Public Class Form1
         End If
     End Sub
 
-    Public Sub fo()
+    Public Sub 调整布局()
         GroupBox1.Width = Me.Width - 20
         WebBrowser1.Width = Me.Width - 20
         WebBrowser1.Height = Me.Height - 100
     End Sub
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        fo()
+        调整布局()
         WebBrowser1.Navigate("about:blank")
         c = 0
         版本检测()
     End Sub
 
     Private Sub Form1_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
-        fo()
+        调整布局()
     End Sub
 
     Private Sub ToolStripStatusLabel1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripStatusLabel1.Click
