@@ -43,7 +43,7 @@ Public Class Form1
     "doDocument(document);" & vbCrLf & _
     "</script>"
     Dim bm As String = ""
-    Dim c As Object, tmp As String
+    Dim 完成次数 As Object, tmp As String
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Try
@@ -51,7 +51,7 @@ Public Class Form1
                 WebBrowser2.Navigate(url.Text.Trim)
                 状态.Text = "打开:" & url.Text.Trim
                 版本检测()
-                c = 0
+                完成次数 = 0
             End If
         Catch ex As Exception
             状态.Text = ex.Message
@@ -191,9 +191,9 @@ Public Class Form1
     End Function
 
     Private Sub WebBrowser2_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser2.DocumentCompleted
-        If c = 1 Then
+        If 完成次数 = 1 Then
         Else
-            c = c + 1
+            完成次数 = 完成次数 + 1
             Dim yuming As String = WebBrowser2.Url.Authority
             tmp = WebBrowser2.DocumentText
             tmp = tmp.Replace("src=""//", "src=""http://")
@@ -214,7 +214,7 @@ Public Class Form1
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         调整布局()
         WebBrowser1.Navigate("about:blank")
-        c = 0
+        完成次数 = 0
         版本检测()
     End Sub
 
