@@ -173,21 +173,19 @@ Public Class Form1
     End Function
 
     Function strCut(ByVal strContent As Object, ByVal StartStr As Object, ByVal EndStr As Object, ByVal CutType As Object) As String
-        Dim NowPos As Object = ""
-        Dim MidStr As Object = ""
+        Dim Start_Pos As Object = ""
         Dim End_Pos As Object = ""
-        NowPos = strContent
         On Error Resume Next
-        If InStr(NowPos, StartStr) = 0 Then Return ""
+        If InStr(strContent, StartStr) = 0 Then Return ""
         Select Case CutType
             Case 1
-                MidStr = InStr(NowPos, StartStr)
-                End_Pos = InStr(MidStr, NowPos, EndStr) + Len(EndStr)
+                Start_Pos = InStr(strContent, StartStr)
+                End_Pos = InStr(Start_Pos, strContent, EndStr) + Len(EndStr)
             Case 2
-                MidStr = InStr(NowPos, StartStr) + Len(StartStr)
-                End_Pos = InStr(MidStr, NowPos, EndStr)
+                Start_Pos = InStr(strContent, StartStr) + Len(StartStr)
+                End_Pos = InStr(Start_Pos, strContent, EndStr)
         End Select
-        strCut = Mid(NowPos, MidStr, End_Pos - MidStr)
+        strCut = Mid(strContent, Start_Pos, End_Pos - Start_Pos)
     End Function
 
     Private Sub WebBrowser2_DocumentCompleted(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles WebBrowser2.DocumentCompleted
