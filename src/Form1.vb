@@ -147,13 +147,13 @@ Public Class Form1
     End Sub
 
     Function getpage(ByVal url As String)
-        Dim myurl = CreateObject("msxml2.xmlhttp")
-        With myurl
+        Dim xmlhttp = CreateObject("msxml2.xmlhttp")
+        With xmlhttp
             .Open("get", url, False)
             .send()
             getpage = bytestobstr(.responsebody)
         End With
-        myurl = Nothing
+        xmlhttp = Nothing
     End Function
 
     Function bytestobstr(ByVal body)
